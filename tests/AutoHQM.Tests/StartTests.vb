@@ -1,0 +1,26 @@
+Public Class StartTests
+    <Fact>
+    Sub StartShowsHeaderStartupRowsAndSettings()
+        Dim f As fmMain = ShowMain()
+        Dim oRows As List(Of String) = GridRows(f)
+        Assert.Equal({" Time", " Type", " Message"}, From c As ColumnHeader In f.fgList.Columns Select c.Text)
+        Assert.Contains("啟動參數" & vbTab & "SmtpLogin:autohqm@localhost", oRows)
+        Assert.Contains("啟動參數" & vbTab & "AutoMailTime:06:00", oRows)
+        Assert.Contains("啟動參數" & vbTab & "MailTo:hq@localhost", oRows)
+        Assert.Contains("啟動參數" & vbTab & "未設定電子郵箱登入密碼", oRows)
+        Assert.Contains(oRows, Function(r) r.StartsWith("啟動參數" & vbTab & "Driver={PostgreSQL Unicode}") AndAlso r.EndsWith("Pwd=****;"))
+        Assert.Contains(oRows, Function(r) r.StartsWith("本機 IP "))
+        Assert.Contains(oRows, Function(r) r.StartsWith("執行路徑" & vbTab) AndAlso r.Contains("AutoHQM"))
+        Assert.Contains(oRows, Function(r) r.StartsWith("程式日期" & vbTab))
+        Assert.Equal({"作業", "設定"}, From p As TabPage In f.tabPage.TabPages Select p.Text)
+        Assert.Equal(Format(Date.Today, "yyyy/MM/dd"), f.lblDate.Text)
+        Assert.StartsWith("總記憶體: ", f.lblMsg.Text)
+        Assert.Equal("hq@localhost", f.txtMailTo.Text)
+        Assert.Equal("autohqm@localhost", f.txtSmtpLogin.Text)
+        Assert.Equal("06:00", f.txtAutoMailTime.Text)
+        Assert.Equal("", f.txtSmtpPWD.Text)
+        Pump(1100)
+        Assert.Matches("^\d\d:\d\d:\d\d$", f.lblMode.Text)
+        f.Close()
+    End Sub
+End Class
