@@ -197,7 +197,11 @@ Err_Handler:
 
     Public Function IsProcessRunning(ByVal psName As String) As Boolean
         For Each oProc As Process In Process.GetProcesses
-            If String.Equals(oProc.ProcessName, psName, StringComparison.OrdinalIgnoreCase) Then Return True
+            Try
+                If String.Equals(oProc.ProcessName, psName, StringComparison.OrdinalIgnoreCase) Then Return True
+            Catch ex As InvalidOperationException
+                ' The process ended while the list was read.
+            End Try
         Next
         Return False
     End Function
@@ -208,7 +212,11 @@ Err_Handler:
     Public Sub ListProcessRunning()
         Dim sList As New StringBuilder
         For Each oProc As Process In Process.GetProcesses
-            sList.AppendLine(oProc.ProcessName & vbTab & oProc.Id)
+            Try
+                sList.AppendLine(oProc.ProcessName & vbTab & oProc.Id)
+            Catch ex As InvalidOperationException
+                ' The process ended while the list was read.
+            End Try
         Next
         frmMsg.ShowMsg(sList.ToString, "", False)
     End Sub
