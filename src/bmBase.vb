@@ -183,16 +183,20 @@ Err_Handler:
     End Sub
 
     ''' <summary>
-    ''' Enter or Down moves the focus to the next control of the active form, Up to the previous.
+    ''' Enter or Down moves the focus to the next control of the form that holds the focus, Up to
+    ''' the previous.
     ''' </summary>
     Public Sub KeyMove(ByVal pKeyCode As Keys)
-        Dim oForm As Form = Form.ActiveForm
-        If oForm Is Nothing Then Exit Sub
-        If pKeyCode = Keys.Enter Or pKeyCode = Keys.Down Then
-            oForm.SelectNextControl(oForm.ActiveControl, True, True, True, True)
-        ElseIf pKeyCode = Keys.Up Then
-            oForm.SelectNextControl(oForm.ActiveControl, False, True, True, True)
-        End If
+        For Each oForm As Form In Application.OpenForms
+            If oForm.ContainsFocus Then
+                If pKeyCode = Keys.Enter Or pKeyCode = Keys.Down Then
+                    oForm.SelectNextControl(oForm.ActiveControl, True, True, True, True)
+                ElseIf pKeyCode = Keys.Up Then
+                    oForm.SelectNextControl(oForm.ActiveControl, False, True, True, True)
+                End If
+                Exit Sub
+            End If
+        Next
     End Sub
 
     Public Function IsProcessRunning(ByVal psName As String) As Boolean

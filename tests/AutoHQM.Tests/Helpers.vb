@@ -77,6 +77,12 @@ Module Helpers
         Return Directory.GetFiles(MailDir)
     End Function
 
+    ''' <summary>The one mail stored since pBefore was listed, decoded.</summary>
+    Function NewMail(ByVal pBefore As String()) As String
+        WaitFor(Function() MailFiles.Except(pBefore).Any, 10)
+        Return ReadMail(MailFiles.Except(pBefore).Single)
+    End Function
+
     ''' <summary>Subject, recipients and body of a stored mail, decoded by Python's email package.</summary>
     Function ReadMail(ByVal psFile As String) As String
         Dim oInfo As New ProcessStartInfo("/usr/bin/python3", "-c ""import email,email.policy,sys;m=email.message_from_binary_file(open(sys.argv[1],'rb'),policy=email.policy.default);print(m['subject']);print(m['to']);print(m.get_body().get_content())"" """ & psFile & """")

@@ -32,7 +32,7 @@ Public Class ReportTests
         f.txtSmtpPWD.Text = "secret"
         f.txtAutoMailTime.Text = Format(dtRun, "HH:mm")
         f.cmdSetup.PerformClick()
-        Dim iMails As Integer = MailFiles.Length
+        Dim oMails As String() = MailFiles()
         Using oAutoDD As Process = StartAutoDD()
             Try
                 Assert.True(WaitFor(Function() GridRows(f).Any(Function(r) r.StartsWith("定時作業")) AndAlso GridRows(fUnset).Where(Function(r) r.StartsWith("定時作業")).Count() = 3, 80))
@@ -43,9 +43,7 @@ Public Class ReportTests
         End Using
         Assert.Contains("定時作業" & vbTab & " AutoHQM系統回報OK=>report@localhost", GridRows(f))
         Assert.Equal({"MailTo沒有設定", "SmtpLogin沒有設定", "SmtpPWD沒有設定"}, From r In GridRows(fUnset) Where r.StartsWith("定時作業") Select r.Split(vbTab)(1))
-        Dim oNew As String() = MailFiles()
-        Assert.Equal(iMails + 1, oNew.Length)
-        Dim sMail As String = ReadMail(oNew.OrderBy(Function(s) File.GetLastWriteTime(s)).Last)
+        Dim sMail As String = NewMail(oMails)
         Assert.StartsWith(sOPDate & "交易資料轉入報告" & vbLf & "report@localhost" & vbLf & "AutoDD服務執行中.", sMail)
         Assert.Contains("應轉入的分店銷售資料數:2", sMail)
         Assert.Contains("已轉入的分店銷售資料數:1", sMail)
