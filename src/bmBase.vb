@@ -179,7 +179,12 @@ Err_Handler:
     ''' Opens the text file in the desktop's viewer.
     ''' </summary>
     Public Sub OpenTxtFile(ByVal psFile As String)
-        Process.Start(psFile)
+        Try
+            Process.Start(psFile)
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono on Linux starts no viewer for a document itself: the desktop's opener does.
+            Process.Start("xdg-open", """" & psFile & """")
+        End Try
     End Sub
 
     ''' <summary>

@@ -279,7 +279,7 @@ Err_Handler:
         OpenFileDialog1.FileName = ""
         Dim startInfo As New System.Diagnostics.ProcessStartInfo
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-            System.Diagnostics.Process.Start(OpenFileDialog1.FileName)
+            OpenTxtFile(OpenFileDialog1.FileName)
         End If
         Exit Sub
 Err_Handler:
