@@ -35,14 +35,22 @@ Public Module bmBase
         For Each sLine As String In File.ReadAllLines(psFile)
             sLine = sLine.Trim
             If sLine.StartsWith("[") Then
-                bSection = String.Equals(sLine.Trim("["c, "]"c).Trim, psSection, StringComparison.OrdinalIgnoreCase)
-            ElseIf bSection AndAlso InStr(sLine, "=") > 0 Then
-                If String.Equals(LeftFS(sLine, InStr(sLine, "=") - 1).Trim, psKey, StringComparison.OrdinalIgnoreCase) Then
-                    Return Mid(sLine, InStr(sLine, "=") + 1).Trim
-                End If
+                bSection = IsIniSection(sLine, psSection)
+            ElseIf bSection AndAlso IsIniKey(sLine, psKey) Then
+                Return Mid(sLine, InStr(sLine, "=") + 1).Trim
             End If
         Next
         Return ""
+    End Function
+
+    ''' <summary>True when the trimmed line is the header of section psSection, case ignored.</summary>
+    Private Function IsIniSection(ByVal psLine As String, ByVal psSection As String) As Boolean
+        Return String.Equals(psLine.Trim("["c, "]"c).Trim, psSection, StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    ''' <summary>True when the trimmed line sets key psKey, case ignored.</summary>
+    Private Function IsIniKey(ByVal psLine As String, ByVal psKey As String) As Boolean
+        Return InStr(psLine, "=") > 0 AndAlso String.Equals(LeftFS(psLine, InStr(psLine, "=") - 1).Trim, psKey, StringComparison.OrdinalIgnoreCase)
     End Function
 
     ''' <summary>
@@ -65,13 +73,11 @@ Public Module bmBase
             Dim sLine As String = oLines(i).Trim
             If sLine.StartsWith("[") Then
                 If iSection >= 0 Then Exit For
-                If String.Equals(sLine.Trim("["c, "]"c).Trim, "PARAM", StringComparison.OrdinalIgnoreCase) Then iSection = i
-            ElseIf iSection >= 0 AndAlso InStr(sLine, "=") > 0 Then
-                If String.Equals(LeftFS(sLine, InStr(sLine, "=") - 1).Trim, psKey, StringComparison.OrdinalIgnoreCase) Then
-                    oLines(i) = psKey & "=" & psValue
-                    File.WriteAllLines(gINIFile, oLines)
-                    Exit Sub
-                End If
+                If IsIniSection(sLine, "PARAM") Then iSection = i
+            ElseIf iSection >= 0 AndAlso IsIniKey(sLine, psKey) Then
+                oLines(i) = psKey & "=" & psValue
+                File.WriteAllLines(gINIFile, oLines)
+                Exit Sub
             End If
         Next
         If iSection < 0 Then
