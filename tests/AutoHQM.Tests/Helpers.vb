@@ -21,10 +21,6 @@ Module Helpers
         Return f
     End Function
 
-    Function App_Path() As String
-        Return App.Path
-    End Function
-
     Sub Pump(ByVal piMs As Integer)
         Dim dtEnd As Date = Now.AddMilliseconds(piMs)
         Do
