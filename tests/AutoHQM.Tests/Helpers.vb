@@ -60,10 +60,14 @@ Module Helpers
         GetType(Control).GetMethod(psOn, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
     End Sub
 
-    Sub Sql(ByVal psSQL As String)
+    ''' <summary>Runs SQL on the HQ database; pValues fill its ? placeholders in order.</summary>
+    Sub Sql(ByVal psSQL As String, ParamArray pValues() As Object)
         Using oCnt As New OdbcConnection(getIni(Path.Combine(App.Path, "AutoHQM.ini.orig"), "PARAM", "GCNT"))
             oCnt.Open()
             Using oCmd As New OdbcCommand(psSQL, oCnt)
+                For Each oValue As Object In pValues
+                    oCmd.Parameters.Add(New OdbcParameter With {.Value = oValue})
+                Next
                 oCmd.ExecuteNonQuery()
             End Using
         End Using

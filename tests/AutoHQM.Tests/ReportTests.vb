@@ -11,7 +11,7 @@ Public Class ReportTests
     Private Sub PutStores(ByVal psOPDate As String)
         Sql("delete from m_check; delete from store")
         Sql("insert into store values ('S01', ''), ('S02', 'new'), ('X03', 'XX closed')")
-        Sql("insert into m_check values ('S01', '" & psOPDate & "')")
+        Sql("insert into m_check values ('S01', ?)", psOPDate)
     End Sub
 
     <Fact>
