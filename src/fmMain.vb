@@ -186,9 +186,9 @@ Err_Handler:
     End Sub
     ''' <summary>
     ''' Fires every second. It switches itself off while working and back on at EndOfScan, so a slow
-    ''' database query or mail send cannot start a second pass. The report is sent only from the
-    ''' tick whose seconds read "00" in the minute equal to msAutoMailTime. That value must
-    ''' therefore be the zero-padded "HH:mm" form CheckTime enforces; "6:00" never matches.
+    ''' database query or mail send cannot start a second pass. The report is sent once, from the
+    ''' first tick in the minute equal to msAutoMailTime (CheckRunTime). That value must therefore
+    ''' be the zero-padded "HH:mm" form CheckTime enforces; "6:00" never matches.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         On Error GoTo Err_Handler
@@ -208,10 +208,7 @@ Err_Handler:
             mMsgList.RemoveAt(0)
         Loop
         '--------------------------------------
-        If RightFS(sHHMMSS, 2) <> "00" Then
-            GoTo EndOfScan
-        End If
-        If Mid(sHHMMSS, 1, 5) = msAutoMailTime Then
+        If CheckRunTime(msAutoMailTime) Then
             Dim sOPDate As String = GetOPDate()
             Dim sMailContent As String = GetMailContent(sOPDate)
             Dim sSubject As String = sOPDate & "交易資料轉入報告"
@@ -301,7 +298,7 @@ Err_Handler:
         Dim oFile As FileInfo = My.Computer.FileSystem.GetFileInfo(smPath & "\" & sFileName)
         dtFileUpdate = oFile.CreationTime
 
-        Dim tooltip1 As New System.Windows.Forms.ToolTip()
+        Static tooltip1 As New System.Windows.Forms.ToolTip(components)
         tooltip1.SetToolTip(lblProgID, dtFileUpdate)
         Exit Sub
 Err_Handler:
@@ -457,6 +454,7 @@ Err_Handler:
         If Not dicAssignTime.ContainsKey(sSettingTime) Then
             dicAssignTime.Add(sSettingTime, False) '第?分時執行過=false
         End If
+        If FormatFS(Now, "HH:mm") <> psTime Then dicAssignTime(sSettingTime) = False '時段已過，可再執行
         If dicAssignTime(sSettingTime) Then '今天這時段已執行過
             GoTo Exit_Function
         End If
@@ -567,7 +565,7 @@ Err_Handler:
         If sEmail = "" Then Exit Sub
         Dim sSubject As String
         Dim sMessage As String
-        sZipFile = App.Path & "\Z" & Format(Now, "yymmddHHmm") & ".zip"
+        sZipFile = App.Path & "\Z" & Format(Now, "yyMMddHHmm") & ".zip"
         Dim filenames = IO.Directory.EnumerateFiles(sDRWD, "*.*")
 
         For Each filename In filenames
@@ -737,6 +735,7 @@ Err_Handler:
         If oRS.EOF Then
             sMailContent = sMailContent & vbNewLine & vbNewLine & "沒有設定分店資料"
             GetMailContent = sMailContent
+            goFC.Close()
             Exit Function
         End If
         Do While Not oRS.EOF
@@ -750,8 +749,6 @@ Err_Handler:
         iLoadStores = 0
         oRS = goFC.Execute("", 0)
         ' iLoadStores counts every m_check row for the date, including stores not in subDic.
-        ' Example: 10 expected stores and 11 rows, one from an XX store. The counts differ, so the
-        ' heading below is printed with no store listed under it.
         Do While Not oRS.EOF
             sStoreid = oRS("StoreID")
             iLoadStores = iLoadStores + 1
@@ -761,9 +758,9 @@ Err_Handler:
             oRS.MoveNext()
         Loop
         sMailContent = sMailContent & vbNewLine & vbNewLine & "已轉入的分店銷售資料數:" & iLoadStores
-        ' Missing stores are listed only when the two counts differ. The subDic entries still
-        ' False are the stores with no m_check row.
-        If iLoadStores <> subDic.Count Then
+        ' Missing stores are listed whenever one is left: the subDic entries still False are the
+        ' stores with no m_check row, even when rows of other stores make the counts match.
+        If subDic.ContainsValue(False) Then
             sMailContent = sMailContent & vbNewLine & vbNewLine & "未轉入的分店:"
             For Each sKey In subDic.Keys
                 If Not subDic(sKey) Then

@@ -39,6 +39,13 @@ Public Class PublicCallsTests
         Using oZip As ZipArchive = ZipFile.OpenRead(sZip)
             Assert.Equal({"a.txt", "b.txt"}, oZip.Entries.Select(Function(e) e.Name).OrderBy(Function(s) s))
         End Using
+        ' ZipAndMail names its zip by month, not minute, so another month's run is not added to it.
+        If Now.Second >= 55 Then Pump(6000)
+        putIni("WVC_Path", sDir)
+        putIni("WVC_EMail", "wvc@localhost")
+        Dim sMonthZip As String = App.Path & "\Z" & Format(Now, "yyMMddHHmm") & ".zip"
+        CallPrivate(f, "ZipAndMail")
+        Assert.Contains("a.txt壓縮為" & sMonthZip & "完成", File.ReadAllText(gLOGFile))
         Dim s7za As String = Path.Combine(App.Path, "7za.exe")
         File.Delete(s7za)
         Try

@@ -16,12 +16,13 @@ Public Class ReportTests
 
     <Fact>
     Sub TimerMailsReportAtTheSetMinuteAndNamesEachMissingSetting()
-        If Now.Second >= 50 Then Pump((61 - Now.Second) * 1000)
+        If Now.Second >= 50 Or Now.Second = 0 Then Pump((62 - Now.Second) Mod 60 * 1000)
         Dim dtRun As Date = Now.AddMinutes(1)
         Dim sOPDate As String = Format(If(dtRun.Minute < 20, dtRun.AddDays(-1), dtRun), "yyyy/MM/dd")
         PutStores(sOPDate)
         Dim fUnset As fmMain = ShowMain()
-        SetField(fUnset, "msAutoMailTime", Format(dtRun, "HH:mm"))
+        ' This one's minute is already running, past second 00: it still reports, once.
+        SetField(fUnset, "msAutoMailTime", Format(Now, "HH:mm"))
         SetField(fUnset, "msMailTo", "")
         SetField(fUnset, "msSmtpLogin", "")
         Dim f As fmMain = ShowMain()
@@ -54,7 +55,7 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Sub ReportBodyWhenNoDatabaseOrNoStoresOrAutoDDStopped()
+    Sub ReportBodyWhenNoDatabaseOrNoStoresOrAutoDDStoppedOrAStoreMissingWithCountsEqual()
         Dim f As fmMain = ShowMain()
         Dim sCntStr As String = gCntStr
         gCntStr = "Driver={PostgreSQL Unicode};Server=localhost;Port=1;"
@@ -62,6 +63,9 @@ Public Class ReportTests
         gCntStr = sCntStr
         Sql("delete from m_check; delete from store")
         Assert.Equal("AutoDD服務已停止!!!" & vbNewLine & vbNewLine & "沒有設定分店資料", CallPrivate(f, "GetMailContent", msYesterday))
+        PutStores(msYesterday)
+        Sql("insert into m_check values ('X03', ?)", msYesterday)
+        Assert.EndsWith("已轉入的分店銷售資料數:2" & vbNewLine & vbNewLine & "未轉入的分店:" & vbNewLine & "S02", CallPrivate(f, "GetMailContent", msYesterday))
         f.Close()
     End Sub
 
