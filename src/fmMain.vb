@@ -22,7 +22,7 @@ Public Class fmMain
     Dim miThreadCount As Integer
     Private Sub StopService()
     End Sub
-    Private Sub StartServive()
+    Private Sub StartService()
         On Error GoTo Err_Handler
         Dim msName As String = ""
         Dim msIP As String = ""
@@ -31,7 +31,7 @@ Public Class fmMain
 
         Exit Sub
 Err_Handler:
-        ErrorProc("StartServive")
+        ErrorProc("StartService")
         Resume Next
     End Sub
     Private Sub initForm()
@@ -163,7 +163,7 @@ Err_Handler:
         TimerStart.Enabled = False
         writeFG("", "Service started...")
 
-        StartServive()
+        StartService()
         cmdStop.Visible = True
         cmdExec.Visible = False
         Exit Sub
@@ -259,11 +259,11 @@ Err_Handler:
     ''' Values are in KB: 8 GB of RAM shows as 8,388,608K.
     ''' </summary>
     Private Sub showMemUsage()
-        Dim i As Integer
+        Dim iAvail As Integer
         Dim iMem As Integer
-        i = My.Computer.Info.AvailablePhysicalMemory / 1024
+        iAvail = My.Computer.Info.AvailablePhysicalMemory / 1024
         iMem = My.Computer.Info.TotalPhysicalMemory / 1024
-        lblMsg.Text = _T("總記憶體", "") & ": " & Format(iMem, "#,##0") & "K, " & _T("可用量", "") & ": " & Format(i, "#,##0") & "K"
+        lblMsg.Text = _T("總記憶體", "") & ": " & Format(iMem, "#,##0") & "K, " & _T("可用量", "") & ": " & Format(iAvail, "#,##0") & "K"
     End Sub
 
     Private Sub cmdViewLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdViewLog.Click
@@ -786,15 +786,15 @@ Err_Handler:
     ''' </summary>
     Private Function GetOPDate() As String
         On Error GoTo Err_Handler
-        Dim iSMtp As Integer
+        Dim iMinute As Integer
         If msAutoMailTime = "" Then
             'OPDate =YD
             Return Format(Now.AddDays(-1), "yyyy/MM/dd")
         End If
         '數字大於20表示OPDate=自動轉入時間所記錄當天
-        iSMtp = CInt(ValFS(RightFS(msAutoMailTime, 2)))
+        iMinute = CInt(ValFS(RightFS(msAutoMailTime, 2)))
         '數字20以下指OPDate=YD
-        If iSMtp < 20 Then
+        If iMinute < 20 Then
             Return Format(Now.AddDays(-1), "yyyy/MM/dd")
         End If
         Return Format(Now, "yyyy/MM/dd")
