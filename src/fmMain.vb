@@ -111,11 +111,9 @@ Err_Handler:
         Timer1.Interval = 1000
         Timer1.Enabled = True '開啟定時器
         showMemUsage()
-        Dim ctl As Control
-        ctl = Me
 
         '以下依參數 F.TITLE設定
-        initCaption(ctl)
+        initCaption(Me)
         pag1.Text = _T("作業", "")
         pag2.Text = _T("設定", "")
 
@@ -193,10 +191,8 @@ Err_Handler:
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         On Error GoTo Err_Handler
         Dim sMsg As String = ""
-        Dim sHHMMSS As String
         Dim msg As String = ""
-        sHHMMSS = Format(Now(), "HH:mm:ss")
-        lblMode.Text = sHHMMSS
+        lblMode.Text = Format(Now(), "HH:mm:ss")
         Timer1.Enabled = False
         ' Caps the on-screen list: past 1000 rows it drops back to the header row only.
         If fgList.Rows > 1000 Then fgList.Rows = 1
