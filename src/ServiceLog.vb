@@ -1,7 +1,6 @@
 Imports AutoHQM.bmBase
 ''' <summary>
-''' Service call log record. Both the class and the name passed to the base are "ServiceLog", not
-''' the file name ServLog.
+''' Service call log record. Both the class and the name passed to the base are "ServiceLog".
 ''' </summary>
 Public Class ServiceLog
     Inherits AutoHQM.FitsData
